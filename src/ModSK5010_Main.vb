@@ -148,7 +148,11 @@ Public Module ModSK5010_Main
         gdtbTenpoTotal = New DataTable
         gdtbBumonTotal = New DataTable
         gdtbSname = New DataTable
-        Application.Run(New mFrmSK5010)
+        ' The designer makes the host disabled; Mono ignores Close on a disabled form, so it is enabled
+        ' here. While the modal dialog is open the host takes no input either way.
+        Dim frm As New mFrmSK5010
+        frm.Enabled = True
+        Application.Run(frm)
     End Sub
 
     ''' <summary>The store's name from the code master (MAIN 1), or "" when it has none.</summary>

@@ -1,0 +1,16 @@
+#!/usr/bin/env bash
+# Builds SK5010 and its tests, makes sure PostgreSQL, the test database ($TEST_DB, default sk5010_test)
+# and the cups-pdf printer are there, and runs the tests under Xvfb.
+set -e
+cd "$(dirname "$0")"
+db=${TEST_DB:-sk5010_test}
+./setup-db.sh "$db"
+if command -v cupsd >/dev/null; then
+  pgrep -x cupsd >/dev/null || cupsd
+  lpstat -p PDF >/dev/null 2>&1 || lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E
+fi
+dotnet build -nologo -v q tests/Tests.vbproj
+out=tests/bin/Debug/net48
+sed -i "s/Database=[A-Za-z0-9_]*</Database=$db</" "$out/INI/初期設定.xml"
+export MONO_IOMAP=all
+xvfb-run -a -s "-screen 0 1280x1024x24" mono "$out/xunit.console.exe" "$out/Tests.dll" -noappdomain -parallel none -xml "$out/results.xml" "$@"
