@@ -17,9 +17,13 @@ Public Module Driver
 
     ''' <summary>Starts from the shipped settings and no definition file unless keepDefinition.</summary>
     Public Sub RunProgram(ByVal keepDefinition As Boolean, ParamArray steps() As Func(Of Boolean))
+        ResetFiles(keepDefinition)
+        ContinueProgram(steps)
+    End Sub
+
+    Public Sub ResetFiles(ByVal keepDefinition As Boolean)
         File.WriteAllBytes(SettingsFile, mbytSettings)
         If Not keepDefinition Then File.Delete(DefinitionFile)
-        ContinueProgram(steps)
     End Sub
 
     ''' <summary>Starts the program again, keeping the settings and definition files as they are.</summary>
