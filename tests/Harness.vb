@@ -75,13 +75,22 @@ Public Module Driver
         Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
     End Function
 
-    ''' <summary>Posts keys (SendKeys syntax) to the form once it is active.</summary>
+    ''' <summary>Posts keys (SendKeys syntax) to the form: run-tests.sh runs a window manager so it can be active.</summary>
     Public Sub Keys(ByVal frm As Form, ByVal strKeys As String)
-        frm.BeginInvoke(Sub()
-                            frm.Activate()
-                            Windows.Forms.SendKeys.SendWait(strKeys)
-                        End Sub)
+        frm.Activate()
+        Windows.Forms.SendKeys.Send(strKeys)
     End Sub
+
+    ''' <summary>A step that answers the open save-file dialog with strFile, or cancels it when strFile is Nothing.</summary>
+    Public Function SaveAs(ByVal strFile As String) As Func(Of Boolean)
+        Return Function()
+                   Dim dlg As Form = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name = "DialogForm")
+                   If dlg Is Nothing OrElse Not dlg.Visible Then Return False
+                   If strFile IsNot Nothing Then dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = strFile
+                   dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = If(strFile Is Nothing, "Cancel", "Save")).PerformClick()
+                   Return True
+               End Function
+    End Function
 
     ''' <summary>A step that waits for a form of type T and then does act with it.</summary>
     Public Function OnForm(Of T As Form)(ByVal act As Action(Of T)) As Func(Of Boolean)
