@@ -75,10 +75,15 @@ Public Module Driver
         Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
     End Function
 
-    ''' <summary>Posts keys (SendKeys syntax) to the form: run-tests.sh runs a window manager so it can be active.</summary>
+    ''' <summary>
+    ''' Posts one key to the form as its KeyDown, written as in SendKeys: "{F12}", "+{F1}" for Shift+F1.
+    ''' (Mono's SendKeys does not deliver function keys here.)
+    ''' </summary>
     Public Sub Keys(ByVal frm As Form, ByVal strKeys As String)
-        frm.Activate()
-        Windows.Forms.SendKeys.Send(strKeys)
+        Dim keyData As Windows.Forms.Keys = CType([Enum].Parse(GetType(Windows.Forms.Keys), strKeys.Trim("+"c, "{"c, "}"c)), Windows.Forms.Keys)
+        If strKeys.StartsWith("+") Then keyData = keyData Or Windows.Forms.Keys.Shift
+        Dim onKeyDown As Reflection.MethodInfo = GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        frm.BeginInvoke(Sub() onKeyDown.Invoke(frm, {New KeyEventArgs(keyData)}))
     End Sub
 
     ''' <summary>A step that answers the open save-file dialog with strFile, or cancels it when strFile is Nothing.</summary>
