@@ -195,8 +195,8 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         objMrstmp = CType(mrs店別ｱｲﾃﾑ別売上在庫構成比.Template.Clone(), GrapeCity.Win.ElTabelle.Template)
         ' Drops template columns from just past the TTL column. With 5 stores, the stores fill
         ' columns 2 to 6, TTL is column 7, and removal starts at column 8. The second argument
-        ' evaluates to 80 - 5 + 2 + 1 = 78.
-        objMrstmp.Cells.RemoveColumn(gdtbTenpoTotal.Rows.Count + C_ﾃﾞｰﾀ開始位置 + 1, C_MAX_列数 - gdtbTenpoTotal.Rows.Count + C_ﾃﾞｰﾀ開始位置 + 1, False)
+        ' evaluates to 80 - (5 + 2 + 1) = 72.
+        objMrstmp.Cells.RemoveColumn(gdtbTenpoTotal.Rows.Count + C_ﾃﾞｰﾀ開始位置 + 1, C_MAX_列数 - (gdtbTenpoTotal.Rows.Count + C_ﾃﾞｰﾀ開始位置 + 1), False)
         mrs店別ｱｲﾃﾑ別売上在庫構成比.Template = objMrstmp
 
         ReDim Me.mdecTenpo_Uriage(0)
@@ -279,8 +279,8 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
 
                 '          ブレ－ク判定
                 If mintBumon_Key <> CInt(mRow_Main("BUMON")) Then
-                    ' The department total must be written before mintBumon_Key moves on, because
-                    ' subﾃﾞｰﾀ設定＿Bumon looks up gdtbBumonTotal by that key.
+                    ' The department total must be written before its sums are reset for the next
+                    ' department.
                     Call subﾃﾞｰﾀ設定＿Bumon(iRow, C_ﾃﾞｰﾀ開始位置 + gdtbTenpoTotal.Rows.Count)
                     mdecBumon_Uriage = 0D
                     mdecBumon_Zaiko = 0D
@@ -1001,7 +1001,7 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
 
     ''' <summary>
     ''' Writes the department sums into the TTL column of row intI. The share is the department sum
-    ''' over that department's gdtbBumonTotal row, times 100, unrounded: 300 against 1200 gives 25.
+    ''' over the 9999 row of gdtbBumonTotal, times 100, unrounded: 300 against 1200 gives 25.
     ''' A missing key or a zero on either side shows 0.
     ''' </summary>
     Private Sub subﾃﾞｰﾀ設定＿Bumon(ByVal intI As Integer, ByVal intJ As Integer)
@@ -1011,12 +1011,12 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         '売上
         mrs店別ｱｲﾃﾑ別売上在庫構成比.GetMRow(intI)(intJ, C_売上行).Value = mdecBumon_Uriage
         '売上構成比を求める
-        objRow(0) = mintBumon_Key
+        objRow(0) = 9999
         objRowKey = gdtbBumonTotal.Rows.Find(objRow)
         If objRowKey Is Nothing Then
             mrs店別ｱｲﾃﾑ別売上在庫構成比.GetMRow(intI)(intJ, C_売上_構成比行).Value = 0
         Else
-            '部門計に対して自己の売上割合
+            '総計に対して自己の売上割合
             If mdecBumon_Uriage = 0 Or CDec(objRowKey("URIAGE")) = 0 Then
                 mrs店別ｱｲﾃﾑ別売上在庫構成比.GetMRow(intI)(intJ, C_売上_構成比行).Value = 0
             Else
@@ -1028,12 +1028,12 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         '在庫
         mrs店別ｱｲﾃﾑ別売上在庫構成比.GetMRow(intI)(intJ, C_在庫行).Value = mdecBumon_Zaiko
         '在庫構成比を求める
-        objRow(0) = mintBumon_Key
+        objRow(0) = 9999
         objRowKey = gdtbBumonTotal.Rows.Find(objRow)
         If objRowKey Is Nothing Then
             mrs店別ｱｲﾃﾑ別売上在庫構成比.GetMRow(intI)(intJ, C_在庫_構成比行).Value = 0
         Else
-            '部門計に対して自己の在庫割合
+            '総計に対して自己の在庫割合
             If mdecBumon_Zaiko = 0 Or CDec(objRowKey("ZAIKO")) = 0 Then
                 mrs店別ｱｲﾃﾑ別売上在庫構成比.GetMRow(intI)(intJ, C_在庫_構成比行).Value = 0
             Else

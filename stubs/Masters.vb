@@ -56,6 +56,17 @@ Public Class clsBumon
 
     Public Function FncBUMON_DT_Get_Print(ByVal dtb As DataTable, ByVal blnItemTenpo As Boolean, ByVal blnAllTenpo As Boolean,
                                           ByVal strTenpo_Str As String, ByVal strBumon_Str As String) As Boolean
+        If Not blnItemTenpo Then Return True
+        ' A lists the stores, B the departments; the caller's fragments name their codes A.CD and B.CD.
+        Dim dtbAB As New DataTable
+        Dim cmd As New OracleCommand("SELECT A.CD AS TENPO, B.CD AS BUMON FROM SNAME A, SNAME B WHERE A.KAISYA = :KAISYA AND A.MAIN = 1" &
+                                     " AND B.KAISYA = :KAISYA AND B.MAIN = 6" & strTenpo_Str & strBumon_Str, mcnnMate)
+        cmd.Parameters.AddWithValue("KAISYA", mintKaisya)
+        Call New OracleDataAdapter(cmd).Fill(dtbAB)
+        For Each row As DataRow In dtbAB.Rows
+            Dim objKey() As Object = {CInt(row("TENPO")), CInt(row("BUMON"))}
+            If dtb.Rows.Find(objKey) Is Nothing Then dtb.Rows.Add(objKey(0), objKey(1), 0D, 0D)
+        Next
         Return True
     End Function
 End Class
