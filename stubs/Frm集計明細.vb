@@ -122,8 +122,8 @@ Public Class Frm集計明細
             If gPara基本(i).blnWhereFlag And i > 1 And mstrCol(i) <> "" Then strWhere &= fncWhere(cmd, i)
         Next
         lstGroup.Sort(Function(a, b) gPara基本(a).intGroup.CompareTo(gPara基本(b).intGroup))
-        Dim strGroup As String = String.Join(", ", lstGroup.Select(Function(n) "G" & mstrCol(n)))
-        Dim strCols As String = String.Join("", lstGroup.Select(Function(n) mstrCol(n) & " AS G" & mstrCol(n) & ", "))
+        Dim strGroup As String = String.Join(", ", lstGroup.Select(Function(n) """G" & mstrCol(n) & """"))
+        Dim strCols As String = String.Join("", lstGroup.Select(Function(n) mstrCol(n) & " AS ""G" & mstrCol(n) & """, "))
 
         Dim lstKbn As New List(Of Integer), lstSgn As New List(Of Integer)
         For i = 0 To gPara取得.Length - 1
@@ -135,7 +135,7 @@ Public Class Frm集計明細
             If gPara明細(i).blnGetFlag Then
                 Dim m As String = mstrMeisai(i)
                 strU &= ", " & m & " AS U_" & m & ", 0 AS T_" & m
-                strT &= ", 0, K.SGN * Z." & m
+                strT &= ", 0 AS U_" & m & ", K.SGN * Z." & m & " AS T_" & m
                 If blnUri Then strSum &= ", SUM(U_" & m & ") AS URIALL_" & m
                 If blnZai Then strSum &= ", SUM(T_" & m & ") AS TOT1_" & m
             End If
