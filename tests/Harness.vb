@@ -50,6 +50,11 @@ Public Module Driver
                         busy = False
                     End Sub
                 tmr.Start()
+                AddHandler Windows.Forms.Application.ThreadException,
+                    Sub(sender, e)
+                        failure = e.Exception
+                        Windows.Forms.Application.ExitThread()
+                    End Sub
                 SK5010.ModSK5010_Main.Main()
                 tmr.Dispose()
             End Sub)
