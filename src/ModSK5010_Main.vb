@@ -149,12 +149,13 @@ Public Module ModSK5010_Main
         gdtbBumonTotal = New DataTable
         gdtbSname = New DataTable
         ' The designer makes the host disabled; Mono ignores Close on a disabled form, so it is enabled
-        ' here. While the modal dialog is open the host takes no input either way. The host closes
-        ' itself from inside that dialog's loop, which Mono's Application.Run does not notice, so it
-        ' runs as a modal form of its own.
+        ' here. While the modal dialog is open the host takes no input either way. The host may close
+        ' itself from inside that dialog's loop, which Mono's Application.Run does not notice, so its
+        ' closing ends the loop.
         Dim frm As New mFrmSK5010
         frm.Enabled = True
-        frm.ShowDialog()
+        AddHandler frm.FormClosed, Sub() Application.ExitThread()
+        Application.Run(frm)
     End Sub
 
     ''' <summary>The store's name from the code master (MAIN 1), or "" when it has none.</summary>

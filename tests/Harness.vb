@@ -45,7 +45,7 @@ Public Module Driver
                         Catch ex As Exception
                             failure = ex
                             index = steps.Length
-                            Windows.Forms.Application.ExitThread()
+                            CloseAll()
                         End Try
                         busy = False
                     End Sub
@@ -53,7 +53,7 @@ Public Module Driver
                 AddHandler Windows.Forms.Application.ThreadException,
                     Sub(sender, e)
                         failure = e.Exception
-                        Windows.Forms.Application.ExitThread()
+                        CloseAll()
                     End Sub
                 SK5010.ModSK5010_Main.Main()
                 tmr.Dispose()
@@ -63,6 +63,13 @@ Public Module Driver
         If Not t.Join(120000) Then Throw New TimeoutException("the program did not end")
         If failure IsNot Nothing Then Throw New Exception("step " & index & ": " & failure.Message, failure)
         If index < steps.Length Then Throw New Exception("the program ended before step " & index)
+    End Sub
+
+    ''' <summary>Closes every open window, the innermost first, so a failed test ends the program.</summary>
+    Private Sub CloseAll()
+        For Each frm As Form In Windows.Forms.Application.OpenForms.Cast(Of Form)().Reverse().ToList()
+            frm.Close()
+        Next
     End Sub
 
     ''' <summary>The open form of type T, or Nothing.</summary>
