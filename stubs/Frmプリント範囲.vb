@@ -336,10 +336,10 @@ Namespace Frmプリント範囲
             subKey(e)
         End Sub
 
-        ''' <summary>Runs key n when Fkey(n), after checking the box being typed in: 3 resets, 13 asks for the staff number, any other goes to the host.</summary>
+        ''' <summary>Runs key n when Fkey(n), after checking the box being typed in when no error stands: 3 resets, 13 asks for the staff number, any other goes to the host.</summary>
         Private Sub subKey(ByVal n As Integer)
             If Not Fkey(n) Then Return
-            If TypeOf ActiveControl Is NnsTextBox.NnsTextBox AndAlso Not mblnChk_Cancel Then subChk(CType(ActiveControl, NnsTextBox.NnsTextBox))
+            If Not mblnERR_On AndAlso Not mblnChk_Cancel AndAlso TypeOf ActiveControl Is NnsTextBox.NnsTextBox Then subChk(CType(ActiveControl, NnsTextBox.NnsTextBox))
             Select Case n
                 Case 3
                     subInit()

@@ -1,0 +1,111 @@
+Imports System.IO
+Imports Frmプリント範囲
+Imports Npgsql
+
+''' <summary>The condition dialog as a user meets it from the program's start with the default definition.</summary>
+Public Class DialogTests
+
+    Private Shared Function Msg(ByVal dlg As mFrmプリント範囲) As String
+        Return dlg.CntFP.Controls("lblMsg").Text
+    End Function
+
+    Private Shared Function DbToday() As String
+        Using cnn As New NpgsqlConnection(Db.Connection())
+            cnn.Open()
+            Return CStr(New NpgsqlCommand("SELECT to_char(now(), 'YYYY/MM/DD')", cnn).ExecuteScalar())
+        End Using
+    End Function
+
+    ''' <summary>Presses a key through the dialog's own key handling (SendKeys reached no window in these runs).</summary>
+    Private Shared Sub Press(ByVal dlg As mFrmプリント範囲, ByVal key As Windows.Forms.Keys)
+        dlg.BeginInvoke(Sub() dlg.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg, {New KeyEventArgs(key)}))
+    End Sub
+
+    <Fact>
+    Public Sub BadDateShowsGuidanceF12RefusesAndF3PutsTodayBack()
+        Db.Seed()
+        Dim dlg As mFrmプリント範囲 = Nothing
+        Dim strToday As String = DbToday()
+        Driver.RunProgram(False,
+            Driver.OnForm(Of mFrmプリント範囲)(
+                Sub(d)
+                    dlg = d
+                    Assert.True(d.Controls("btn選択1").Visible And d.Controls("btn選択19").Visible)
+                    Assert.True(d.txt年月日２From.Visible And Not d.txt年月日２To.Visible)
+                    Assert.True(d.txt年月日３From.Visible And d.txt年月日３To.Visible)
+                    Assert.Equal({strToday, strToday, strToday}, {d.txt年月日２From.Text, d.txt年月日３From.Text, d.txt年月日３To.Text})
+                    Assert.Equal({"上代", "下代", "数量"}, {d.rbn1_1.Text, d.rbn1_2.Text, d.rbn1_3.Text})
+                    Assert.True(d.rbn1_1.Visible And d.rbn1_1.Checked And Not d.rbn1_2.Checked And d.chk1_1.Checked)
+                    d.txt年月日３From.Focus()
+                    d.txt年月日３From.Text = "2026/13/45"
+                    d.txt年月日３To.Focus()
+                End Sub),
+            Function()
+                Assert.Equal("2026/13/45", dlg.txt年月日３From.Text)
+                Assert.Equal("売上対象期間を設定してください。", Msg(dlg))
+                Press(dlg, Windows.Forms.Keys.F12)
+                Return True
+            End Function,
+            Function()
+                If Msg(dlg) <> "入力エラーがあります。内容を確認してください。" Then Return False
+                Press(dlg, Windows.Forms.Keys.F3)
+                Return True
+            End Function,
+            Function()
+                If dlg.txt年月日３From.Text <> strToday Then Return False
+                Assert.False(dlg.mblnERR_On)
+                dlg.Close()
+                Return True
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub UnpickingAStoreChangesLabelAndPickedList()
+        Db.Seed()
+        Dim dlg As mFrmプリント範囲 = Nothing
+        Driver.RunProgram(False,
+            Driver.OnForm(Of mFrmプリント範囲)(
+                Sub(d)
+                    dlg = d
+                    Assert.Equal("本店,駅前店,郊外店", d.lbl店舗NmFrom.Text)
+                    Dim btn As Control = d.Controls("btn選択1")
+                    d.BeginInvoke(Sub() CType(btn, Button).PerformClick())
+                End Sub),
+            Driver.OnForm(Of Frm店舗選択)(
+                Sub(frm)
+                    frm.Controls.OfType(Of CheckedListBox)().First().SetItemChecked(1, False)
+                    CType(frm.AcceptButton, Button).PerformClick()
+                End Sub),
+            Function()
+                If dlg.lbl店舗NmFrom.Text <> "本店,郊外店" Then Return False
+                Assert.Equal({True, False, True}, dlg.gFrm店舗選択.mudtTENPO_SET.Select(Function(t) t.blnTSEL))
+                dlg.Close()
+                Return True
+            End Function)
+    End Sub
+
+    <Fact>
+    Public Sub ShiftF1StaffNumberShowsInHeaderAndIsSavedByF1()
+        Dim dlg As mFrmプリント範囲 = Nothing
+        Driver.RunProgram(False,
+            Driver.OnForm(Of mFrmプリント範囲)(
+                Sub(d)
+                    dlg = d
+                    Press(d, Windows.Forms.Keys.F1 Or Windows.Forms.Keys.Shift)
+                End Sub),
+            Function()
+                Dim frm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Name = "frm担当者")
+                If frm Is Nothing OrElse Not frm.Visible Then Return False
+                frm.Controls.OfType(Of TextBox)().First().Text = "42"
+                CType(frm.AcceptButton, Button).PerformClick()
+                Return True
+            End Function,
+            Function()
+                If dlg.CntHP.Controls("lblHP8").Text <> "00042" Then Return False
+                Press(dlg, Windows.Forms.Keys.F1)
+                Return True
+            End Function)
+        Assert.Contains("<Xml担当者>00042</Xml担当者>", File.ReadAllText(Driver.SettingsFile, Text.Encoding.GetEncoding("Shift_JIS")))
+    End Sub
+
+End Class
