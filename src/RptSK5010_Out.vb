@@ -233,9 +233,9 @@ Public Class RptSK5010_Out
                             dtbTitle.Rows.Add(drow)
                         End If
 
-                        ' When the item flag equals C_得意先 (10) instead of 1, the line prints the
+                        ' When the item flag is C_得意先 (10) or C_担当者 (11), a list, the line prints the
                         ' fixed text 自由選択 with an empty To and TOFLAG 0, so no range is shown.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_得意先 Then
+                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY
@@ -313,7 +313,7 @@ Public Class RptSK5010_Out
                         End If
 
                         ' Same 自由選択 rule as the store item.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_得意先 Then
+                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY
@@ -339,7 +339,7 @@ Public Class RptSK5010_Out
                         End If
 
                         ' Same 自由選択 rule as the store item.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_得意先 Then
+                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY
@@ -364,7 +364,7 @@ Public Class RptSK5010_Out
                         End If
 
                         ' Same 自由選択 rule as the store item.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_得意先 Then
+                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY
@@ -520,7 +520,7 @@ Public Class RptSK5010_Out
                         End If
 
                         ' Same 自由選択 rule as the store item.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_得意先 Then
+                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY

@@ -466,7 +466,7 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         Dim objData As System.Windows.Forms.IDataObject = System.Windows.Forms.Clipboard.GetDataObject()
 
         'クリップボードにビットマップ形式のデータが入っているか確認
-        If objData.GetDataPresent(System.Windows.Forms.DataFormats.Bitmap) Then
+        If objData IsNot Nothing AndAlso objData.GetDataPresent(System.Windows.Forms.DataFormats.Bitmap) Then
             'コピーされた画像を取得 
             Image = CType(objData.GetData(System.Windows.Forms.DataFormats.Bitmap), System.Drawing.Bitmap)
             ' gintSYS_TYPE 0 saves in the working directory. Any other value saves under the
