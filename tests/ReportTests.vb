@@ -58,17 +58,6 @@ Public Class ReportTests
                End Function
     End Function
 
-    ''' <summary>In the save dialog: Cancel when strFile is Nothing, else that name and Save.</summary>
-    Private Shared Function OnSaveDialog(ByVal strFile As String) As Func(Of Boolean)
-        Return Function()
-                   Dim dlg As Form = FileDialog()
-                   If dlg Is Nothing Then Return False
-                   If strFile IsNot Nothing Then All(dlg).OfType(Of ComboBox)().First(Function(c) c.Text.EndsWith(".PDF")).Text = strFile
-                   All(dlg).OfType(Of Button)().First(Function(b) b.Text = If(strFile Is Nothing, "Cancel", "Save")).PerformClick()
-                   Return True
-               End Function
-    End Function
-
     <Fact>
     Public Sub PreviewShowsHeaderConditionsWithFlag11ListAndImageAndPrintNumberWrapsAfter999()
         Db.Seed()
@@ -116,9 +105,9 @@ Public Class ReportTests
         Const C_Printer As String = "<Xmlプリンター\s*/>|<Xmlプリンター>[^<]*</Xmlプリンター>"
         Edit(Driver.DefinitionFile, C_Printer, "<Xmlプリンター>PDF</Xmlプリンター>")
         Edit(Driver.SettingsFile, C_Printer, "<Xmlプリンター>NOSUCH</Xmlプリンター>")
-        Driver.ContinueProgram(ToGrid(), OnGrid("{F7}"), OnSaveDialog(Nothing),
+        Driver.ContinueProgram(ToGrid(), OnGrid("{F7}"), Driver.SaveAs(Nothing),
             OnGrid("{F7}", Function() All(Grid()).First(Function(c) c.Name = "lblMsg").Text = "ファイルの書き出しを中止しました。"),
-            OnSaveDialog(strPdf),
+            Driver.SaveAs(strPdf),
             OnGrid("{F6}", Function() File.Exists(strPdf)),
             OnGrid("{F1}", Function() printed() > intBefore), CloseDialog())
         Dim psi As New ProcessStartInfo("pdftotext", """" & strPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
