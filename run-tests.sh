@@ -11,7 +11,8 @@ if command -v cupsd >/dev/null; then
 fi
 dotnet build -nologo -v q tests/Tests.vbproj
 out=tests/bin/Debug/net48
-sed -i "s/Database=[A-Za-z0-9_]*</Database=$db</" "$out/INI/初期設定.xml"
+# The tests start from the shipped settings, pointed at the test database.
+sed "s/Database=[A-Za-z0-9_]*</Database=$db</" src/INI/初期設定.xml > "$out/INI/初期設定.xml"
 export MONO_IOMAP=all
 status=0
 # A window manager lets the program's windows become active, so keys sent to them arrive.

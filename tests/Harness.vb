@@ -65,10 +65,10 @@ Public Module Driver
         If index < steps.Length Then Throw New Exception("the program ended before step " & index)
     End Sub
 
-    ''' <summary>Closes every open window, the innermost first, so a failed test ends the program.</summary>
+    ''' <summary>Closes every window but the host, the innermost first; the host then closes itself.</summary>
     Private Sub CloseAll()
         For Each frm As Form In Windows.Forms.Application.OpenForms.Cast(Of Form)().Reverse().ToList()
-            frm.Close()
+            If Not TypeOf frm Is SK5010.mFrmSK5010 Then frm.Close()
         Next
     End Sub
 
@@ -109,11 +109,17 @@ Public Module Driver
                End Function
     End Function
 
-    ''' <summary>A step that waits for a form of type T and then does act with it.</summary>
+    ''' <summary>A step that waits for a shown form of type T and then does act with it.</summary>
     Public Function OnForm(Of T As Form)(ByVal act As Action(Of T)) As Func(Of Boolean)
+        Dim seen As T = Nothing
         Return Function()
                    Dim frm As T = Find(Of T)()
                    If frm Is Nothing OrElse Not frm.Visible Then Return False
+                   ' A window is given one tick to finish showing before it is used.
+                   If frm IsNot seen Then
+                       seen = frm
+                       Return False
+                   End If
                    act(frm)
                    Return True
                End Function
