@@ -135,7 +135,8 @@ Public Module Db
     ''' Stores 1 本店, 2 駅前店, 3 郊外店; departments 10 婦人, 20 紳士, 30 子供; seasons 1 春, 2 夏.
     ''' Sales in November 2026 per (store, department, season): KOSU, DKEI, UKEI, URKEI, and one line
     ''' in October and one in December that the period leaves out. Stock movements up to and after
-    ''' 2026/11/30 of KBN 1 (in, +) and KBN 11 (out, -).
+    ''' 2026/11/30 of KBN 1 (in, +) and KBN 11 (out, -), and one of KBN 41, a slot the stock query fetches
+    ''' without a sign, which no figure counts.
     ''' </summary>
     Public Sub Seed()
         Exec("TRUNCATE SNAME, URTZM, ZAIKO_RIREKI;
@@ -149,7 +150,8 @@ INSERT INTO URTZM (HIZUKE, TENPO, BUMON, KISETU, KOSU, DKEI, UKEI, URKEI) VALUES
 INSERT INTO ZAIKO_RIREKI (HIZUKE, TENPO, BUMON, KISETU, KBN, KOSU, DKEI, UKEI, URKEI) VALUES
  (20261001,1,10,1, 1,10,3000,5000,5000),(20261120,1,10,1,11, 2, 600,1000,1000),(20261201,1,10,1, 1,50,9000,9000,9000),
  (20261002,1,20,1, 1, 6,2400,4000,4000),(20261003,2,10,2, 1, 8,2400,4000,4000),(20261004,2,30,2, 1, 4, 800,1600,1600),
- (20261125,2,30,2,11, 1, 200, 400, 400),(20261005,3,20,2, 1, 3,1500,2700,2700),(20261006,3,30,1, 1, 7,1400,2100,2100)")
+ (20261125,2,30,2,11, 1, 200, 400, 400),(20261005,3,20,2, 1, 3,1500,2700,2700),(20261006,3,30,1, 1, 7,1400,2100,2100),
+ (20261110,3,30,1,41, 5, 500, 900, 900)")
     End Sub
 
 End Module
