@@ -149,13 +149,16 @@ Public Module ModSK5010_Main
         gdtbBumonTotal = New DataTable
         gdtbSname = New DataTable
         ' The designer makes the host disabled; Mono ignores Close on a disabled form, so it is enabled
-        ' here. While the modal dialog is open the host takes no input either way. The host may close
-        ' itself from inside that dialog's loop, which Mono's Application.Run does not notice, so its
-        ' closing ends the loop.
+        ' here. While the modal dialog is open the host takes no input either way. Mono's message loop
+        ' does not end when the host closes itself from inside the dialog's loop, so the program runs
+        ' until the host is gone.
         Dim frm As New mFrmSK5010
         frm.Enabled = True
-        AddHandler frm.FormClosed, Sub() Application.ExitThread()
-        Application.Run(frm)
+        frm.Show()
+        Do Until frm.IsDisposed
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
     End Sub
 
     ''' <summary>The store's name from the code master (MAIN 1), or "" when it has none.</summary>
