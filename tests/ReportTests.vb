@@ -52,10 +52,8 @@ Public Class ReportTests
 
     ''' <summary>Once the grid has closed, F1 on the dialog ends the program.</summary>
     Private Shared Function CloseDialog() As Func(Of Boolean)
-        Return Function()
-                   If Grid() IsNot Nothing Then Return False
-                   Return Driver.OnForm(Of mFrmプリント範囲)(Sub(d) Driver.Keys(d, "{F1}"))()
-               End Function
+        Dim onDialog As Func(Of Boolean) = Driver.OnForm(Of mFrmプリント範囲)(Sub(d) Driver.Keys(d, "{F1}"))
+        Return Function() Grid() Is Nothing AndAlso onDialog()
     End Function
 
     <Fact>
