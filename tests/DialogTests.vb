@@ -60,7 +60,7 @@ Public Class DialogTests
     End Sub
 
     <Fact>
-    Public Sub UnpickingAStoreChangesLabelAndPickedList()
+    Public Sub UnpickingAStoreChangesLabelAndReachesTheQuery()
         Db.Seed()
         Dim dlg As mFrmプリント範囲 = Nothing
         Driver.RunProgram(False,
@@ -78,7 +78,19 @@ Public Class DialogTests
                 End Sub),
             Function()
                 If dlg.lbl店舗NmFrom.Text <> "本店,郊外店" Then Return False
-                Assert.Equal({True, False, True}, dlg.gFrm店舗選択.mudtTENPO_SET.Select(Function(t) t.blnTSEL))
+                dlg.txt年月日２From.Text = "2026/11/30"
+                dlg.txt年月日３From.Text = "2026/11/01"
+                dlg.txt年月日３To.Text = "2026/11/30"
+                Press(dlg, Windows.Forms.Keys.F12)
+                Return True
+            End Function,
+            Driver.OnForm(Of SK5010.mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比)(
+                Sub(frm)
+                    Assert.Equal({1, 3}, SK5010.ModSK5010_Main.gFrm集計明細.mudtTENPO_SET)
+                    frm.Close()
+                End Sub),
+            Function()
+                If Driver.Find(Of SK5010.mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比)() IsNot Nothing Then Return False
                 dlg.Close()
                 Return True
             End Function)
