@@ -14,6 +14,7 @@ out=tests/bin/Debug/net48
 # The tests start from the shipped settings, pointed at the test database.
 sed "s/Database=[A-Za-z0-9_]*</Database=$db</" src/INI/初期設定.xml > "$out/INI/初期設定.xml"
 export MONO_IOMAP=all
+rm -f "$out/results.xml"
 status=0
 # A window manager lets the program's windows become active and take focus as on a desktop.
 xvfb-run -a -s "-screen 0 1280x1024x24" bash -c 'matchbox-window-manager -use_titlebar no >/dev/null 2>&1 & sleep 1; mono "$@"' \

@@ -26,15 +26,35 @@ Public Module Driver
         If Not keepDefinition Then File.Delete(DefinitionFile)
     End Sub
 
+    ''' <summary>One UI thread runs every start of the program: Mono's Windows Forms does not take new UI threads well.</summary>
+    Private ReadOnly mqueRuns As New Concurrent.BlockingCollection(Of Action)
+    Private ReadOnly mthrUI As Thread = StartUIThread()
+
+    Private Function StartUIThread() As Thread
+        Dim t As New Thread(Sub()
+                                For Each run As Action In mqueRuns.GetConsumingEnumerable()
+                                    run()
+                                Next
+                            End Sub) With {.IsBackground = True}
+        t.SetApartmentState(ApartmentState.STA)
+        t.Start()
+        Return t
+    End Function
+
     ''' <summary>Starts the program again, keeping the settings and definition files as they are.</summary>
     Public Sub ContinueProgram(ParamArray steps() As Func(Of Boolean))
         Dim failure As Exception = Nothing
         Dim index As Integer = 0
-        Dim t As New Thread(
+        Dim done As New ManualResetEventSlim
+        mqueRuns.Add(
             Sub()
                 Dim busy As Boolean = False
                 Dim deadline As Date = Now.AddSeconds(90)
                 Dim tmr As New Windows.Forms.Timer With {.Interval = 150}
+                Dim onError As ThreadExceptionEventHandler = Sub(sender, e)
+                                                                 failure = e.Exception
+                                                                 CloseAll()
+                                                             End Sub
                 AddHandler tmr.Tick,
                     Sub()
                         If busy Or index >= steps.Length Then Return
@@ -49,18 +69,18 @@ Public Module Driver
                         End Try
                         busy = False
                     End Sub
+                AddHandler Windows.Forms.Application.ThreadException, onError
                 tmr.Start()
-                AddHandler Windows.Forms.Application.ThreadException,
-                    Sub(sender, e)
-                        failure = e.Exception
-                        CloseAll()
-                    End Sub
-                SK5010.ModSK5010_Main.Main()
+                Try
+                    SK5010.ModSK5010_Main.Main()
+                Catch ex As Exception
+                    failure = ex
+                End Try
                 tmr.Dispose()
+                RemoveHandler Windows.Forms.Application.ThreadException, onError
+                done.Set()
             End Sub)
-        t.SetApartmentState(ApartmentState.STA)
-        t.Start()
-        If Not t.Join(120000) Then Throw New TimeoutException("the program did not end")
+        If Not done.Wait(120000) Then Throw New TimeoutException("the program did not end")
         If failure IsNot Nothing Then Throw New Exception("step " & index & ": " & failure.Message, failure)
         If index < steps.Length Then Throw New Exception("the program ended before step " & index)
     End Sub

@@ -95,8 +95,9 @@ Public Class ReportTests
         Db.Seed()
         Dim strPdf As String = Path.Combine(Driver.AppPath, "report_test.PDF")
         Dim strOut As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
-        Dim printed As Func(Of Integer) = Function() If(Directory.Exists(strOut), Directory.GetFiles(strOut).Length, 0)
-        Dim intBefore As Integer = printed()
+        ' cups-pdf names its file after the job, so a new print may replace an older file: the newest time tells.
+        Dim printed As Func(Of Date) = Function() If(Directory.Exists(strOut), Directory.GetFiles(strOut).Select(Function(f) File.GetLastWriteTime(f)).DefaultIfEmpty().Max(), Date.MinValue)
+        Dim datBefore As Date = printed()
         File.Delete(strPdf)
         Driver.RunProgram(False, CloseDialog())
         ' The settings name a printer that is not there, so only the definition's printer can print.
@@ -107,7 +108,7 @@ Public Class ReportTests
             OnGrid("{F7}", Function() All(Grid()).First(Function(c) c.Name = "lblMsg").Text = "ファイルの書き出しを中止しました。"),
             Driver.SaveAs(strPdf),
             OnGrid("{F6}", Function() File.Exists(strPdf)),
-            OnGrid("{F1}", Function() printed() > intBefore), CloseDialog())
+            OnGrid("{F1}", Function() printed() > datBefore), CloseDialog())
         Dim psi As New ProcessStartInfo("pdftotext", """" & strPdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Encoding.UTF8}
         Dim strText As String = Process.Start(psi).StandardOutput.ReadToEnd()
         Assert.Contains("店別ｱｲﾃﾑ別売上在庫構成比", strText)
