@@ -16,8 +16,6 @@ sed "s/Database=[A-Za-z0-9_]*</Database=$db</" src/INI/初期設定.xml > "$out/
 export MONO_IOMAP=all
 rm -f "$out/results.xml"
 status=0
-# A window manager lets the program's windows become active and take focus as on a desktop.
-xvfb-run -a -s "-screen 0 1280x1024x24" bash -c 'matchbox-window-manager -use_titlebar no >/dev/null 2>&1 & sleep 1; mono "$@"' \
-  mono "$out/xunit.console.exe" "$out/Tests.dll" -noappdomain -parallel none -xml "$out/results.xml" "$@" || status=$?
+xvfb-run -a -s "-screen 0 1280x1024x24" mono "$out/xunit.console.exe" "$out/Tests.dll" -noappdomain -parallel none -xml "$out/results.xml" "$@" || status=$?
 sed -n 's/.*<assembly .* passed="\([0-9]*\)" failed="\([0-9]*\)".*/\1 passed, \2 failed/p' "$out/results.xml"
 exit $status
