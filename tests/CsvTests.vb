@@ -22,7 +22,7 @@ Public Class CsvTests
         ' Once the save dialog has closed: note the footer's message, then the next key.
         Dim afterSave = Function(strKey As String) As Func(Of Boolean)
                             Return Function()
-                                       If Windows.Forms.Application.OpenForms.Cast(Of Form)().Any(Function(f) f.GetType().Name = "DialogForm") Then Return False
+                                       If Driver.FindFileDialog() IsNot Nothing Then Return False
                                        msgs.Add(grid().Controls.Find("lblMsg", True)(0).Text)
                                        Driver.Keys(grid(), strKey)
                                        Return True

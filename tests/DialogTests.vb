@@ -16,11 +16,6 @@ Public Class DialogTests
         End Using
     End Function
 
-    ''' <summary>Presses a key through the dialog's own key handling (SendKeys reached no window in these runs).</summary>
-    Private Shared Sub Press(ByVal dlg As mFrmプリント範囲, ByVal key As Windows.Forms.Keys)
-        dlg.BeginInvoke(Sub() dlg.GetType().GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(dlg, {New KeyEventArgs(key)}))
-    End Sub
-
     <Fact>
     Public Sub BadDateShowsGuidanceF12RefusesAndF3PutsTodayBack()
         Db.Seed()
@@ -43,12 +38,12 @@ Public Class DialogTests
             Function()
                 Assert.Equal("2026/13/45", dlg.txt年月日３From.Text)
                 Assert.Equal("売上対象期間を設定してください。", Msg(dlg))
-                Press(dlg, Windows.Forms.Keys.F12)
+                Driver.Keys(dlg, "{F12}")
                 Return True
             End Function,
             Function()
                 If Msg(dlg) <> "入力エラーがあります。内容を確認してください。" Then Return False
-                Press(dlg, Windows.Forms.Keys.F3)
+                Driver.Keys(dlg, "{F3}")
                 Return True
             End Function,
             Function()
@@ -81,7 +76,7 @@ Public Class DialogTests
                 dlg.txt年月日２From.Text = "2026/11/30"
                 dlg.txt年月日３From.Text = "2026/11/01"
                 dlg.txt年月日３To.Text = "2026/11/30"
-                Press(dlg, Windows.Forms.Keys.F12)
+                Driver.Keys(dlg, "{F12}")
                 Return True
             End Function,
             Driver.OnForm(Of SK5010.mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比)(
@@ -103,7 +98,7 @@ Public Class DialogTests
             Driver.OnForm(Of mFrmプリント範囲)(
                 Sub(d)
                     dlg = d
-                    Press(d, Windows.Forms.Keys.F1 Or Windows.Forms.Keys.Shift)
+                    Driver.Keys(d, "+{F1}")
                 End Sub),
             Function()
                 Dim frm As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Name = "frm担当者")
@@ -114,7 +109,7 @@ Public Class DialogTests
             End Function,
             Function()
                 If dlg.CntHP.Controls("lblHP8").Text <> "00042" Then Return False
-                Press(dlg, Windows.Forms.Keys.F1)
+                Driver.Keys(dlg, "{F1}")
                 Return True
             End Function)
         Assert.Contains("<Xml担当者>00042</Xml担当者>", File.ReadAllText(Driver.SettingsFile, Text.Encoding.GetEncoding("Shift_JIS")))

@@ -118,10 +118,15 @@ Public Module Driver
         frm.BeginInvoke(Sub() onKeyDown.Invoke(frm, {New KeyEventArgs(keyData)}))
     End Sub
 
+    ''' <summary>Mono's open save-file dialog, or Nothing.</summary>
+    Public Function FindFileDialog() As Form
+        Return Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name = "DialogForm")
+    End Function
+
     ''' <summary>A step that answers the open save-file dialog with strFile, or cancels it when strFile is Nothing.</summary>
     Public Function SaveAs(ByVal strFile As String) As Func(Of Boolean)
         Return Function()
-                   Dim dlg As Form = Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name = "DialogForm")
+                   Dim dlg As Form = FindFileDialog()
                    If dlg Is Nothing OrElse Not dlg.Visible Then Return False
                    If strFile IsNot Nothing Then dlg.Controls.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("(*.")).Text = strFile
                    dlg.Controls.OfType(Of Button)().First(Function(b) b.Text = If(strFile Is Nothing, "Cancel", "Save")).PerformClick()

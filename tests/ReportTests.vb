@@ -20,10 +20,6 @@ Public Class ReportTests
         Return Driver.Find(Of mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比)()
     End Function
 
-    Private Shared Function FileDialog() As Form
-        Return Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.GetType().Name = "DialogForm")
-    End Function
-
     Private Shared Function All(ByVal c As Control) As IEnumerable(Of Control)
         Return c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(All(k)))
     End Function
@@ -44,7 +40,7 @@ Public Class ReportTests
         Return Function()
                    Dim frm As Form = Grid()
                    If frm Is Nothing OrElse Not frm.Visible OrElse Driver.Find(Of mFrmRptPrint)() IsNot Nothing OrElse
-                      FileDialog() IsNot Nothing OrElse (ready IsNot Nothing AndAlso Not ready()) Then Return False
+                      Driver.FindFileDialog() IsNot Nothing OrElse (ready IsNot Nothing AndAlso Not ready()) Then Return False
                    Driver.Keys(frm, strKeys)
                    Return True
                End Function
