@@ -399,6 +399,7 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         Select Case mintFunc
             Case C_F終了
                 Me.Close()
+                Exit Sub
         End Select
 
         arg1 = New mFrmRptPrint
@@ -407,7 +408,7 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
                 CntFP.mcntFPstrMsg = .mstrMsg_1
             End If
         End With
-        ' This message is shown on every key before the action runs.
+        ' This message is shown on every key but F1 before the action runs.
         CntFP.cntsubFP_Disp(5)
 
         Select Case e
@@ -419,12 +420,14 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
                 ' for PDF.
                 gintPrintType = 1
                 Call arg1.ShowDialog()
+                arg1.Dispose()
                 arg1 = Nothing
 
             Case C_F即印刷
                 Call subScreenImage_Get()
                 gintPrintType = 2
                 Call arg1.ShowDialog()
+                arg1.Dispose()
                 arg1 = Nothing
 
             Case C_FＰＤＦ
@@ -442,6 +445,7 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
                 If intPDF_END = 0 Then
                     gintPrintType = 3
                     Call arg1.ShowDialog()
+                    arg1.Dispose()
                     arg1 = Nothing
                 End If
 
@@ -478,6 +482,7 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
                 '画像をLOCALUSER\<ﾕｰｻﾞID>に保存
                 Image.Save("LOCALUSER\" & gobjCommDB.gstrUSER_ID & "\ScreenImage.bmp", System.Drawing.Imaging.ImageFormat.Bmp)
             End If
+            Image.Dispose()
 
         End If
 

@@ -1747,6 +1747,7 @@ Public Class mFrmSK5010
                         If mdecRec_Cnt > 0 Then
                             '画面の初期化
                             FrmSK5010.ShowDialog()
+                            FrmSK5010.Dispose()
                             FrmSK5010 = Nothing
                         End If
                     End If
@@ -1756,6 +1757,7 @@ Public Class mFrmSK5010
 
         End With
 
+        FrmPrint.Dispose()
         frmプリント範囲 = Nothing
         e = 0
 
@@ -2021,7 +2023,7 @@ Public Class mFrmSK5010
             End If
 
             '仕入先
-            If gudt項目Data(C_仕入先).mintFlag = 1 Then
+            If gudt項目Data(C_仕入先).mintFlag <> 0 Then
                 If gudt項目Data(C_仕入先).mintFlag = 10 Or gudt項目Data(C_仕入先).mintFlag = 11 Then
                     Call sub仕入先_範囲_To_集計()
                 Else
@@ -2036,7 +2038,7 @@ Public Class mFrmSK5010
             End If
 
             'メーカー
-            If gudt項目Data(C_メーカー).mintFlag = 1 Then
+            If gudt項目Data(C_メーカー).mintFlag <> 0 Then
                 If gudt項目Data(C_メーカー).mintFlag = 10 Or gudt項目Data(C_メーカー).mintFlag = 11 Then
                     Call subメーカー_範囲_To_集計()
                 Else

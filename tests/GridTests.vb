@@ -108,4 +108,41 @@ Public Class GridTests
         Assert.Equal("|構成比|0.00|72.73|0.00|57.14", strLines(4))
     End Sub
 
+    ''' <summary>
+    ''' 数量 with the supplier and maker items set to lists (flag 10) and supplier 200 (駅前店's lines) and
+    ''' maker 6 (郊外店's lines) unpicked: only 本店's sales and stock are counted, and only its column shows.
+    ''' </summary>
+    <Fact>
+    Public Sub PickedSuppliersAndMakersNarrowTheQuantities()
+        Db.Seed()
+        Db.Exec("INSERT INTO SNAME VALUES (1,7,100,'甲商事'),(1,7,200,'乙商事'),(1,8,5,'甲'),(1,8,6,'乙');
+UPDATE URTZM SET SIIRE = CASE TENPO WHEN 2 THEN 200 ELSE 100 END, MAKER = CASE TENPO WHEN 3 THEN 6 ELSE 5 END;
+UPDATE ZAIKO_RIREKI SET SIIRE = CASE TENPO WHEN 2 THEN 200 ELSE 100 END, MAKER = CASE TENPO WHEN 3 THEN 6 ELSE 5 END")
+        Driver.RunProgram(False, Driver.OnForm(Of mFrmプリント範囲)(Sub(dlg) Press(dlg, 1)))
+        Driver.Edit(Driver.DefinitionFile, "(<Xml仕入先>[^,]*,[^,]*,)0000", "${1}0010")
+        Driver.Edit(Driver.DefinitionFile, "(<Xmlメーカー>[^,]*,[^,]*,)0000", "${1}0010")
+        Dim unpick = Function(intSel As Integer) Driver.OnForm(Of mFrmプリント範囲)(Sub(dlg) dlg.BeginInvoke(New MethodInvoker(AddressOf CType(dlg.Controls.Find("btn選択" & intSel, True)(0), Button).PerformClick)))
+        Dim strLines() As String = Nothing
+        Driver.ContinueProgram(unpick(7),
+            Driver.OnForm(Of Frm仕入選択)(
+                Sub(frm)
+                    frm.Controls.OfType(Of CheckedListBox)().First().SetItemChecked(1, False)
+                    frm.Close()
+                End Sub),
+            unpick(8),
+            Driver.OnForm(Of Frmメーカー選択)(
+                Sub(frm)
+                    frm.Controls.OfType(Of CheckedListBox)().First().SetItemChecked(1, False)
+                    frm.Close()
+                End Sub),
+            RunWith("2026/11/30", "2026/11/01", "2026/11/30", Function(d) d.rbn1_3),
+            Driver.OnForm(Of mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比)(
+                Sub(frm)
+                    strLines = GridLines(frm)
+                    frm.Close()
+                End Sub),
+            Driver.OnForm(Of mFrmプリント範囲)(Sub(dlg) Press(dlg, 1)))
+        Assert.Equal({"ｱｲﾃﾑ||本店|TTL", "TTL|売上|6|6", "|在庫|14|14"}, {strLines(0), strLines(strLines.Length - 4), strLines(strLines.Length - 2)})
+    End Sub
+
 End Class

@@ -26,6 +26,13 @@ Public Module Driver
         If Not keepDefinition Then File.Delete(DefinitionFile)
     End Sub
 
+    ''' <summary>Replaces what strPattern matches in a Shift_JIS settings or definition file.</summary>
+    Public Sub Edit(ByVal strFile As String, ByVal strPattern As String, ByVal strNew As String)
+        Dim s As String = File.ReadAllText(strFile, Text.Encoding.GetEncoding("Shift_JIS"))
+        Assert.Matches(strPattern, s)
+        File.WriteAllText(strFile, Text.RegularExpressions.Regex.Replace(s, strPattern, strNew), Text.Encoding.GetEncoding("Shift_JIS"))
+    End Sub
+
     ''' <summary>One UI thread runs every start of the program: Mono's Windows Forms does not take new UI threads well.</summary>
     Private ReadOnly mqueRuns As New Concurrent.BlockingCollection(Of Action)
     Private ReadOnly mthrUI As Thread = StartUIThread()

@@ -9,13 +9,6 @@ Public Class ReportTests
 
     Private Shared ReadOnly SJIS As Encoding = Encoding.GetEncoding("Shift_JIS")
 
-    ''' <summary>Replaces what strPattern matches in a Shift_JIS settings or definition file.</summary>
-    Private Shared Sub Edit(ByVal strFile As String, ByVal strPattern As String, ByVal strNew As String)
-        Dim s As String = File.ReadAllText(strFile, SJIS)
-        Assert.Matches(strPattern, s)
-        File.WriteAllText(strFile, Regex.Replace(s, strPattern, strNew), SJIS)
-    End Sub
-
     Private Shared Function Grid() As mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         Return Driver.Find(Of mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比)()
     End Function
@@ -56,8 +49,8 @@ Public Class ReportTests
     Public Sub PreviewShowsHeaderConditionsWithFlag11ListAndImageAndPrintNumberWrapsAfter999()
         Db.Seed()
         Driver.RunProgram(False, CloseDialog())
-        Edit(Driver.DefinitionFile, "(<Xml季節>[^,]*,[^,]*,)0010", "${1}0011")
-        Edit(Driver.SettingsFile, "<XmlPrintNo>\d*</XmlPrintNo>", "<XmlPrintNo>999</XmlPrintNo>")
+        Driver.Edit(Driver.DefinitionFile, "(<Xml季節>[^,]*,[^,]*,)0010", "${1}0011")
+        Driver.Edit(Driver.SettingsFile, "<XmlPrintNo>\d*</XmlPrintNo>", "<XmlPrintNo>999</XmlPrintNo>")
         Dim lines As String() = Nothing
         Dim intImages As Integer
         Using bmp As New Bitmap(64, 48)
@@ -98,8 +91,8 @@ Public Class ReportTests
         Driver.RunProgram(False, CloseDialog())
         ' The settings name a printer that is not there, so only the definition's printer can print.
         Const C_Printer As String = "<Xmlプリンター\s*/>|<Xmlプリンター>[^<]*</Xmlプリンター>"
-        Edit(Driver.DefinitionFile, C_Printer, "<Xmlプリンター>PDF</Xmlプリンター>")
-        Edit(Driver.SettingsFile, C_Printer, "<Xmlプリンター>NOSUCH</Xmlプリンター>")
+        Driver.Edit(Driver.DefinitionFile, C_Printer, "<Xmlプリンター>PDF</Xmlプリンター>")
+        Driver.Edit(Driver.SettingsFile, C_Printer, "<Xmlプリンター>NOSUCH</Xmlプリンター>")
         Driver.ContinueProgram(ToGrid(), OnGrid("{F7}"), Driver.SaveAs(Nothing),
             OnGrid("{F7}", Function() All(Grid()).First(Function(c) c.Name = "lblMsg").Text = "ファイルの書き出しを中止しました。"),
             Driver.SaveAs(strPdf),
