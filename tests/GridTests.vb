@@ -23,6 +23,20 @@ Public Class GridTests
         frm.BeginInvoke(New MethodInvoker(AddressOf btn.PerformClick))
     End Sub
 
+    ''' <summary>A step that clicks the dialog's 選択 button of item n, which opens that item's selection form.</summary>
+    Private Shared Function OpenSelection(ByVal n As Integer) As Func(Of Boolean)
+        Return Driver.OnForm(Of mFrmプリント範囲)(Sub(dlg) dlg.BeginInvoke(New MethodInvoker(AddressOf CType(dlg.Controls.Find("btn選択" & n, True)(0), Button).PerformClick)))
+    End Function
+
+    ''' <summary>A step that unpicks entry i of the selection form T and closes it.</summary>
+    Private Shared Function Unpick(Of T As Form)(ByVal i As Integer) As Func(Of Boolean)
+        Return Driver.OnForm(Of T)(
+            Sub(frm)
+                frm.Controls.OfType(Of CheckedListBox)().First().SetItemChecked(i, False)
+                frm.Close()
+            End Sub)
+    End Function
+
     ''' <summary>The grid's visible rows as the user sees them, cells joined by "|".</summary>
     Private Shared Function GridLines(ByVal frm As Form) As String()
         Dim dgv As DataGridView = frm.Controls.Find("dgv", True).OfType(Of DataGridView)().First()
@@ -89,12 +103,7 @@ Public Class GridTests
         Db.Seed()
         Dim strLines() As String = Nothing
         Driver.RunProgram(False,
-            Driver.OnForm(Of mFrmプリント範囲)(Sub(dlg) dlg.BeginInvoke(New MethodInvoker(AddressOf CType(dlg.Controls.Find("btn選択19", True)(0), Button).PerformClick))),
-            Driver.OnForm(Of Frm季節選択)(
-                Sub(frm)
-                    frm.Controls.OfType(Of CheckedListBox)().First().SetItemChecked(0, False)
-                    frm.Close()
-                End Sub),
+            OpenSelection(19), Unpick(Of Frm季節選択)(0),
             RunWith("2026/11/30", "2026/11/01", "2026/11/30", Function(d) d.rbn1_3),
             Driver.OnForm(Of mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比)(
                 Sub(frm)
@@ -121,20 +130,8 @@ UPDATE ZAIKO_RIREKI SET SIIRE = CASE TENPO WHEN 2 THEN 200 ELSE 100 END, MAKER =
         Driver.RunProgram(False, Driver.OnForm(Of mFrmプリント範囲)(Sub(dlg) Press(dlg, 1)))
         Driver.Edit(Driver.DefinitionFile, "(<Xml仕入先>[^,]*,[^,]*,)0000", "${1}0010")
         Driver.Edit(Driver.DefinitionFile, "(<Xmlメーカー>[^,]*,[^,]*,)0000", "${1}0010")
-        Dim unpick = Function(intSel As Integer) Driver.OnForm(Of mFrmプリント範囲)(Sub(dlg) dlg.BeginInvoke(New MethodInvoker(AddressOf CType(dlg.Controls.Find("btn選択" & intSel, True)(0), Button).PerformClick)))
         Dim strLines() As String = Nothing
-        Driver.ContinueProgram(unpick(7),
-            Driver.OnForm(Of Frm仕入選択)(
-                Sub(frm)
-                    frm.Controls.OfType(Of CheckedListBox)().First().SetItemChecked(1, False)
-                    frm.Close()
-                End Sub),
-            unpick(8),
-            Driver.OnForm(Of Frmメーカー選択)(
-                Sub(frm)
-                    frm.Controls.OfType(Of CheckedListBox)().First().SetItemChecked(1, False)
-                    frm.Close()
-                End Sub),
+        Driver.ContinueProgram(OpenSelection(7), Unpick(Of Frm仕入選択)(1), OpenSelection(8), Unpick(Of Frmメーカー選択)(1),
             RunWith("2026/11/30", "2026/11/01", "2026/11/30", Function(d) d.rbn1_3),
             Driver.OnForm(Of mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比)(
                 Sub(frm)
