@@ -73,10 +73,7 @@ Public Class mFrmSK5010
 
     ''' <summary>
     ''' Item n keeps its From value in field 2n-1 and its To value in field 2n. For example, C_店舗 1
-    ''' gives 1 and 2, and C_年月日４ 23 gives 45 and 46. Several of these constants are also used only
-    ''' for their numbers elsewhere: as field positions 24 to 30 in the definition parsers, as
-    ''' parameter slots in sub集計明細_共通項目作成, and as a message number. Changing any value here moves
-    ''' those reads too.
+    ''' gives 1 and 2, and C_年月日４ 23 gives 45 and 46.
     ''' </summary>
     Private Const C_店舗F As Integer = 1
     Private Const C_年月F As Integer = 3
@@ -543,10 +540,9 @@ Public Class mFrmSK5010
                 .mcntFPcolFColor(17) = Color.Black
 
                 Dim i As Integer
-                ' C_クラスT is used here only for its value 24, so Fkey(1) to Fkey(24) receive the
-                ' footer's display flags. The assignments after mblnChk_Cancel then override keys
-                ' 1, 3, 5 to 8, 12, 13 and 17.
-                For i = 1 To C_クラスT
+                ' Fkey(1) to Fkey(24) receive the footer's display flags. The assignments after
+                ' mblnChk_Cancel then override keys 1, 3, 5 to 8, 12, 13 and 17.
+                For i = 1 To 24
                     gFrmプリント範囲.Fkey(i) = .mcntFPintF_FUNC(i)
                 Next
                 .cntsubFP_Disp(1)
@@ -918,16 +914,15 @@ Public Class mFrmSK5010
         gudt帳票ヘッダー項目Data(i).mstrHeaderNm21 = strData(21)
         gudt帳票ヘッダー項目Data(i).mstrHeaderNm22 = strData(22)
         gudt帳票ヘッダー項目Data(i).mstrHeaderNm23 = strData(23)
-        ' From field 24 on, positions come from constants: C_クラスT is 24, C_委託F 25, C_委託T 26,
-        ' C_レポートF 27, C_レポートT 28, C_レジF 29 and C_レジT 30. Each header string therefore needs at
-        ' least 31 comma-separated fields, or this throws IndexOutOfRangeException.
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm24 = strData(C_クラスT)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm25 = strData(C_委託F)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm26 = strData(C_委託T)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm27 = strData(C_レポートF)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm28 = strData(C_レポートT)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm29 = strData(C_レジF)
-        gudt帳票ヘッダー項目Data(i).mstrHeaderNm30 = strData(C_レジT)
+        ' Each header string needs at least 31 comma-separated fields, or this throws
+        ' IndexOutOfRangeException.
+        gudt帳票ヘッダー項目Data(i).mstrHeaderNm24 = strData(24)
+        gudt帳票ヘッダー項目Data(i).mstrHeaderNm25 = strData(25)
+        gudt帳票ヘッダー項目Data(i).mstrHeaderNm26 = strData(26)
+        gudt帳票ヘッダー項目Data(i).mstrHeaderNm27 = strData(27)
+        gudt帳票ヘッダー項目Data(i).mstrHeaderNm28 = strData(28)
+        gudt帳票ヘッダー項目Data(i).mstrHeaderNm29 = strData(29)
+        gudt帳票ヘッダー項目Data(i).mstrHeaderNm30 = strData(30)
 
     End Sub
 
@@ -961,16 +956,16 @@ Public Class mFrmSK5010
         gudtチェックボックス項目Data(i).mintchkNm4_Y = strData(21)
         gudtチェックボックス項目Data(i).mstrchkNm4 = strData(22)
         gudtチェックボックス項目Data(i).mblnchkNm5Flag = CBool(strData(23))
-        ' Here C_クラスT to C_レジT stand for fields 24 to 30. They give the X, Y and caption of box 5,
-        ' then the flag, X, Y and caption of box 6. The string needs at least 31 fields; the
-        ' default strings end with a comma, which gives 32.
-        gudtチェックボックス項目Data(i).mintchkNm5_X = strData(C_クラスT)
-        gudtチェックボックス項目Data(i).mintchkNm5_Y = strData(C_委託F)
-        gudtチェックボックス項目Data(i).mstrchkNm5 = strData(C_委託T)
-        gudtチェックボックス項目Data(i).mblnchkNm6Flag = CBool(strData(C_レポートF))
-        gudtチェックボックス項目Data(i).mintchkNm6_X = strData(C_レポートT)
-        gudtチェックボックス項目Data(i).mintchkNm6_Y = strData(C_レジF)
-        gudtチェックボックス項目Data(i).mstrchkNm6 = strData(C_レジT)
+        ' Fields 24 to 30 give the X, Y and caption of box 5, then the flag, X, Y and caption of
+        ' box 6. The string needs at least 31 fields; the default strings end with a comma, which
+        ' gives 32.
+        gudtチェックボックス項目Data(i).mintchkNm5_X = strData(24)
+        gudtチェックボックス項目Data(i).mintchkNm5_Y = strData(25)
+        gudtチェックボックス項目Data(i).mstrchkNm5 = strData(26)
+        gudtチェックボックス項目Data(i).mblnchkNm6Flag = CBool(strData(27))
+        gudtチェックボックス項目Data(i).mintchkNm6_X = strData(28)
+        gudtチェックボックス項目Data(i).mintchkNm6_Y = strData(29)
+        gudtチェックボックス項目Data(i).mstrchkNm6 = strData(30)
 
     End Sub
 
@@ -1001,16 +996,15 @@ Public Class mFrmSK5010
         gudtラジオボックス項目Data(i).mintchkNm4_Y = strData(21)
         gudtラジオボックス項目Data(i).mstrchkNm4 = strData(22)
         gudtラジオボックス項目Data(i).mblnchkNm5Flag = CBool(strData(23))
-        ' This uses the same field layout as the check-box parser, with positions 24 to 30 taken
-        ' from C_クラスT to C_レジT. The leading full-width space in the default radio strings only
-        ' touches field 0, which is never read.
-        gudtラジオボックス項目Data(i).mintchkNm5_X = strData(C_クラスT)
-        gudtラジオボックス項目Data(i).mintchkNm5_Y = strData(C_委託F)
-        gudtラジオボックス項目Data(i).mstrchkNm5 = strData(C_委託T)
-        gudtラジオボックス項目Data(i).mblnchkNm6Flag = CBool(strData(C_レポートF))
-        gudtラジオボックス項目Data(i).mintchkNm6_X = strData(C_レポートT)
-        gudtラジオボックス項目Data(i).mintchkNm6_Y = strData(C_レジF)
-        gudtラジオボックス項目Data(i).mstrchkNm6 = strData(C_レジT)
+        ' This uses the same field layout as the check-box parser. The leading full-width space in
+        ' the default radio strings only touches field 0, which is never read.
+        gudtラジオボックス項目Data(i).mintchkNm5_X = strData(24)
+        gudtラジオボックス項目Data(i).mintchkNm5_Y = strData(25)
+        gudtラジオボックス項目Data(i).mstrchkNm5 = strData(26)
+        gudtラジオボックス項目Data(i).mblnchkNm6Flag = CBool(strData(27))
+        gudtラジオボックス項目Data(i).mintchkNm6_X = strData(28)
+        gudtラジオボックス項目Data(i).mintchkNm6_Y = strData(29)
+        gudtラジオボックス項目Data(i).mstrchkNm6 = strData(30)
 
     End Sub
 
@@ -1818,8 +1812,8 @@ Public Class mFrmSK5010
             .gParaヒント(8).strHinto = " /*+ INDEX(idotz idotz_idx_3) */ "
             '```````````````````````````````````````````````
             .gPara取得(C_年月日２F).blnGetFlag = True
-            .gPara取得(C_店舗F).blnGetFlag = True
-            .gPara取得(C_店舗F).intTotal41 = 1
+            .gPara取得(1).blnGetFlag = True
+            .gPara取得(1).intTotal41 = 1
             .gPara取得(7).blnGetFlag = True
             .gPara取得(7).intTotal41 = 1
             .gPara取得(8).blnGetFlag = True
@@ -2128,10 +2122,9 @@ Public Class mFrmSK5010
                 ' everything. This comparison is on strings, not numbers.
                 If CStr(gFrmプリント範囲.txt品番From.Text) = "" And CStr(gFrmプリント範囲.txt品番to.Text) >= "zzzzzzzzzzzzzzz" Then
                 Else
-                    ' C_委託T is used only for its value 26, the 品番 parameter slot. The range itself
-                    ' travels as text in gstrHINBANFrom and gstrHINBANTo, not in lngFrom and
-                    ' lngTo.
-                    .gPara基本(C_委託T).blnWhereFlag = True
+                    ' The range travels as text in gstrHINBANFrom and gstrHINBANTo, not in lngFrom
+                    ' and lngTo.
+                    .gPara基本(26).blnWhereFlag = True
                     .gstrHINBANFrom = gFrmプリント範囲.txt品番From.Text
                     .gstrHINBANTo = gFrmプリント範囲.txt品番to.Text
                 End If
@@ -2141,10 +2134,9 @@ Public Class mFrmSK5010
             If gudt項目Data(C_カラー).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtカラーFrom.Text) = 0 And CLng(gFrmプリント範囲.txtカラーTo.Text) >= 999 Then
                 Else
-                    ' C_レポートF is used here only for its value 27, the カラー parameter slot.
-                    .gPara基本(C_レポートF).blnWhereFlag = True
-                    .gPara基本(C_レポートF).lngFrom = CLng(gFrmプリント範囲.txtカラーFrom.Text)
-                    .gPara基本(C_レポートF).lngTo = CLng(gFrmプリント範囲.txtカラーTo.Text)
+                    .gPara基本(27).blnWhereFlag = True
+                    .gPara基本(27).lngFrom = CLng(gFrmプリント範囲.txtカラーFrom.Text)
+                    .gPara基本(27).lngTo = CLng(gFrmプリント範囲.txtカラーTo.Text)
                 End If
             End If
 
@@ -2152,10 +2144,9 @@ Public Class mFrmSK5010
             If gudt項目Data(C_サイズ).mintFlag = 1 Then
                 If CLng(gFrmプリント範囲.txtサイズFrom.Text) = 0 And CLng(gFrmプリント範囲.txtサイズTo.Text) >= 999 Then
                 Else
-                    ' C_レポートT is used here only for its value 28, the サイズ parameter slot.
-                    .gPara基本(C_レポートT).blnWhereFlag = True
-                    .gPara基本(C_レポートT).lngFrom = CLng(gFrmプリント範囲.txtサイズFrom.Text)
-                    .gPara基本(C_レポートT).lngTo = CLng(gFrmプリント範囲.txtサイズTo.Text)
+                    .gPara基本(28).blnWhereFlag = True
+                    .gPara基本(28).lngFrom = CLng(gFrmプリント範囲.txtサイズFrom.Text)
+                    .gPara基本(28).lngTo = CLng(gFrmプリント範囲.txtサイズTo.Text)
                 End If
             End If
 
@@ -2166,11 +2157,10 @@ Public Class mFrmSK5010
                 Else
                     If CLng(gFrmプリント範囲.txt季節From.Text) = 0 And CLng(gFrmプリント範囲.txt季節To.Text) >= 999 Then
                     Else
-                        ' C_レジF is used here only for its value 29, the 季節 parameter slot.
                         ' sub季節_範囲_To_集計 sets the same slot in list mode.
-                        .gPara基本(C_レジF).blnWhereFlag = True
-                        .gPara基本(C_レジF).lngFrom = CLng(gFrmプリント範囲.txt季節From.Text)
-                        .gPara基本(C_レジF).lngTo = CLng(gFrmプリント範囲.txt季節To.Text)
+                        .gPara基本(29).blnWhereFlag = True
+                        .gPara基本(29).lngFrom = CLng(gFrmプリント範囲.txt季節From.Text)
+                        .gPara基本(29).lngTo = CLng(gFrmプリント範囲.txt季節To.Text)
                     End If
                 End If
             End If
@@ -2313,7 +2303,7 @@ Public Class mFrmSK5010
         With gFrm集計明細
 
             l = -1
-            .gPara基本(C_レジF).blnWhereFlag = True
+            .gPara基本(29).blnWhereFlag = True
 
             ReDim .mudtKISETU_SET(-1)
 
@@ -2349,9 +2339,7 @@ Public Class mFrmSK5010
         frmプリント範囲.CntFP.mcntFPintPbar(1) = 1
         frmプリント範囲.CntFP.cntsubFP_Disp(6)
         With gobjCommDB
-            ' C_季節F is used here only for its value 37, as the number of the message shown while
-            ' the run is in progress.
-            If .FncGET_MSG(C_季節F, C_季節F) = True Then
+            If .FncGET_MSG(37, 37) = True Then
                 gFrmプリント範囲.CntFP.mcntFPstrMsg = .mstrMsg_1
             End If
             gFrmプリント範囲.CntFP.cntsubFP_Disp(5)
@@ -2436,9 +2424,9 @@ Public Class mFrmSK5010
         Dim row As DataRow
         dt = gdtbTenpoTotal.Clone
 
-        ' INDEX numbers the stores in sorted order, starting at 2, the same value as C_ﾃﾞｰﾀ開始位置.
-        ' For example, stores 1, 5 and 9 get 2, 3 and 4.
-        ii = 2
+        ' INDEX numbers the stores in sorted order, starting at the first data column. For example,
+        ' stores 1, 5 and 9 get 2, 3 and 4.
+        ii = C_ﾃﾞｰﾀ開始位置
         For i = 0 To gdtbTenpoTotal.Rows.Count - 1
             row = gdtbTenpoTotal.Rows(i)
             row.Item("INDEX") = ii
