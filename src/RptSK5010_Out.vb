@@ -7,8 +7,7 @@ Public Class RptSK5010_Out
     Inherits DataDynamics.ActiveReports.ActiveReport
 
     ''' <summary>
-    ''' Each constant is both an item number and the index into gFrmプリント範囲.gudt項目Data. C_店舗 to C_部門
-    ''' also serve as radio option values compared with gintRbnFlag1 and gintRbnFlag2.
+    ''' Each constant is both an item number and the index into gFrmプリント範囲.gudt項目Data.
     ''' </summary>
     Const C_店舗 As Integer = 1
     Const C_年月 As Integer = 2
@@ -141,19 +140,19 @@ Public Class RptSK5010_Out
             Select Case cnt
                 Case 1
                     With gudtラジオボックス項目Data(cnt)
-                        ' The radio line prints only when entry 1 has mintFlag equal to C_店舗 (1).
+                        ' The radio line prints only when entry 1 has mintFlag 1.
                         ' The text is the group name, two spaces, then the option name chosen by
                         ' gintRbnFlag1. A gintRbnFlag1 outside 1 to 4 makes the label visible but
                         ' leaves its text as laid out.
-                        If .mintFlag = C_店舗 Then
+                        If .mintFlag = 1 Then
                             Me.lbl11.Visible = True
-                            If gintRbnFlag1 = C_店舗 Then
+                            If gintRbnFlag1 = 1 Then
                                 Me.lbl11.Text = .mstrGbxNm & Space(2) & .mstrchkNm1
-                            ElseIf gintRbnFlag1 = C_年月 Then
+                            ElseIf gintRbnFlag1 = 2 Then
                                 Me.lbl11.Text = .mstrGbxNm & Space(2) & .mstrchkNm2
-                            ElseIf gintRbnFlag1 = C_日付 Then
+                            ElseIf gintRbnFlag1 = 3 Then
                                 Me.lbl11.Text = .mstrGbxNm & Space(2) & .mstrchkNm3
-                            ElseIf gintRbnFlag1 = C_大分 Then
+                            ElseIf gintRbnFlag1 = 4 Then
                                 Me.lbl11.Text = .mstrGbxNm & Space(2) & .mstrchkNm4
                             End If
                         End If
@@ -162,19 +161,19 @@ Public Class RptSK5010_Out
                     With gudtラジオボックス項目Data(cnt)
                         ' Slot 2 accepts options 1 to 6 through gintRbnFlag2; otherwise the same
                         ' rule as slot 1.
-                        If .mintFlag = C_店舗 Then
+                        If .mintFlag = 1 Then
                             Me.lbl12.Visible = True
-                            If gintRbnFlag2 = C_店舗 Then
+                            If gintRbnFlag2 = 1 Then
                                 Me.lbl12.Text = .mstrGbxNm & Space(2) & .mstrchkNm1
-                            ElseIf gintRbnFlag2 = C_年月 Then
+                            ElseIf gintRbnFlag2 = 2 Then
                                 Me.lbl12.Text = .mstrGbxNm & Space(2) & .mstrchkNm2
-                            ElseIf gintRbnFlag2 = C_日付 Then
+                            ElseIf gintRbnFlag2 = 3 Then
                                 Me.lbl12.Text = .mstrGbxNm & Space(2) & .mstrchkNm3
-                            ElseIf gintRbnFlag2 = C_大分 Then
+                            ElseIf gintRbnFlag2 = 4 Then
                                 Me.lbl12.Text = .mstrGbxNm & Space(2) & .mstrchkNm4
-                            ElseIf gintRbnFlag2 = C_分類 Then
+                            ElseIf gintRbnFlag2 = 5 Then
                                 Me.lbl12.Text = .mstrGbxNm & Space(2) & .mstrchkNm5
-                            ElseIf gintRbnFlag2 = C_部門 Then
+                            ElseIf gintRbnFlag2 = 6 Then
                                 Me.lbl12.Text = .mstrGbxNm & Space(2) & .mstrchkNm6
                             End If
                         End If
@@ -233,9 +232,9 @@ Public Class RptSK5010_Out
                             dtbTitle.Rows.Add(drow)
                         End If
 
-                        ' When the item flag is C_得意先 (10) or C_担当者 (11), a list, the line prints the
+                        ' When the item flag is 10 or 11, a list, the line prints the
                         ' fixed text 自由選択 with an empty To and TOFLAG 0, so no range is shown.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
+                        If .mintFlag = 10 Or .mintFlag = 11 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY
@@ -313,7 +312,7 @@ Public Class RptSK5010_Out
                         End If
 
                         ' Same 自由選択 rule as the store item.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
+                        If .mintFlag = 10 Or .mintFlag = 11 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY
@@ -339,7 +338,7 @@ Public Class RptSK5010_Out
                         End If
 
                         ' Same 自由選択 rule as the store item.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
+                        If .mintFlag = 10 Or .mintFlag = 11 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY
@@ -364,7 +363,7 @@ Public Class RptSK5010_Out
                         End If
 
                         ' Same 自由選択 rule as the store item.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
+                        If .mintFlag = 10 Or .mintFlag = 11 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY
@@ -520,7 +519,7 @@ Public Class RptSK5010_Out
                         End If
 
                         ' Same 自由選択 rule as the store item.
-                        If .mintFlag = C_得意先 Or .mintFlag = C_担当者 Then
+                        If .mintFlag = 10 Or .mintFlag = 11 Then
                             intJ = intJ + 1
                             drow = dtbTitle.NewRow
                             drow("POSY") = .mintPosY

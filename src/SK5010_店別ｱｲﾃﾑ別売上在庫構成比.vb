@@ -91,10 +91,10 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         CntFP.mcntFP_Init()
         CntFP.mcntFPintF_FUNC(0) = True
         CntFP.mcntFPintF_FUNC(C_F終了) = True
-        CntFP.mcntFPstrL_NAME(1) = "F" & C_F終了
-        CntFP.mcntFPstrB_NAME(1) = "終了"
-        CntFP.mcntFPcolBColor(1) = Color.LightCoral
-        CntFP.mcntFPcolFColor(1) = Color.Black
+        CntFP.mcntFPstrL_NAME(C_F終了) = "F" & C_F終了
+        CntFP.mcntFPstrB_NAME(C_F終了) = "終了"
+        CntFP.mcntFPcolBColor(C_F終了) = Color.LightCoral
+        CntFP.mcntFPcolFColor(C_F終了) = Color.Black
 
         CntFP.mcntFPintF_FUNC(C_F中止) = False
         CntFP.mcntFPstrL_NAME(C_F中止) = "F" & C_F中止
