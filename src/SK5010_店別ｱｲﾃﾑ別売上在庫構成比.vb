@@ -188,7 +188,6 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
 
         Dim Row() As Object '配列を宣言
         Dim objMrstmp As GrapeCity.Win.ElTabelle.Template
-        objMrstmp = New GrapeCity.Win.ElTabelle.Template
 
         ' The template is cloned, edited and assigned back so the column change applies to the
         ' sheet.
@@ -392,17 +391,16 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
 
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
 
-        Dim mintFunc As Integer = e
-        Dim arg1 As mFrmRptPrint
+        Dim FrmPrint As mFrmRptPrint
         Dim intPDF_END As Integer
 
-        Select Case mintFunc
+        Select Case e
             Case C_F終了
                 Me.Close()
                 Exit Sub
         End Select
 
-        arg1 = New mFrmRptPrint
+        FrmPrint = New mFrmRptPrint
         With gobjCommDB
             If .FncGET_MSG(37, 37) Then
                 CntFP.mcntFPstrMsg = .mstrMsg_1
@@ -419,16 +417,16 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
                 ' gintPrintType is set before ShowDialog: 1 for preview, 2 for immediate print, 3
                 ' for PDF.
                 gintPrintType = 1
-                Call arg1.ShowDialog()
-                arg1.Dispose()
-                arg1 = Nothing
+                Call FrmPrint.ShowDialog()
+                FrmPrint.Dispose()
+                FrmPrint = Nothing
 
             Case C_F即印刷
                 Call subScreenImage_Get()
                 gintPrintType = 2
-                Call arg1.ShowDialog()
-                arg1.Dispose()
-                arg1 = Nothing
+                Call FrmPrint.ShowDialog()
+                FrmPrint.Dispose()
+                FrmPrint = Nothing
 
             Case C_FＰＤＦ
                 Call subScreenImage_Get()
@@ -444,9 +442,9 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
                 ' The PDF dialog opens only when the file choice returned status 0.
                 If intPDF_END = 0 Then
                     gintPrintType = 3
-                    Call arg1.ShowDialog()
-                    arg1.Dispose()
-                    arg1 = Nothing
+                    Call FrmPrint.ShowDialog()
+                    FrmPrint.Dispose()
+                    FrmPrint = Nothing
                 End If
 
             Case C_FＣＳＶ
@@ -454,8 +452,6 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
                 Call subＣＳＶ書出処理()
 
         End Select
-
-        e = 0
 
     End Sub
 #End Region
@@ -489,7 +485,6 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
     End Sub
 
     Private Sub subＣＳＶ書出処理()
-        Dim strFileName As String
         Dim intCSV_END As Integer
 
         With gobjCommDB
@@ -518,7 +513,6 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
 
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
 
         ' Status 0 means a file was chosen. For 1, 2 and other values only a message is shown and
         ' nothing is written.
@@ -641,7 +635,6 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
 
 
         Dim mintI As Integer = 0
-        Dim mintJ As Integer = 0
 
         Dim mrow As DataRow = Nothing
         Dim strData As String = "ｱｲﾃﾑ名称,"
@@ -676,12 +669,10 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
     ''' in the TENPO order left by subCSV出力用ﾃﾞｰﾀ作成.
     ''' </summary>
     Private Function fncCSV_Write_Item() As Boolean
-        Dim intcol As Integer = gdtbMain.Columns.Count
         Dim intMeisai As Integer = 0
         Dim intI As Integer = 0
         Dim intY As Integer = 0
         Dim mintBumon_Key As Integer = 0
-        Dim intJ As Integer = 0
         Dim intX As Integer = 0
         Dim dvSort As DataView
         Dim dt As DataTable
@@ -780,12 +771,12 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         objRow(0) = mRow_Csv("TENPO")
         objRowKey = gdtbTenpoTotal.Rows.Find(objRow)
         If objRowKey Is Nothing Then
-            mstrData = mstrData & Format(0, "###0.00").ToString & ","
+            mstrData = mstrData & Format(0, "###0.00") & ","
         Else
             If CDec(mRow_Csv("URIAGE")) = 0 Or CDec(objRowKey("URIAGE")) = 0 Then
-                mstrData = mstrData & Format(0, "###0.00").ToString & ","
+                mstrData = mstrData & Format(0, "###0.00") & ","
             Else
-                mstrData = mstrData & Format((CDec(mRow_Csv("URIAGE")) / CDec(objRowKey("URIAGE"))) * 100, "###0.00").ToString & ","
+                mstrData = mstrData & Format((CDec(mRow_Csv("URIAGE")) / CDec(objRowKey("URIAGE"))) * 100, "###0.00") & ","
             End If
 
         End If
@@ -796,12 +787,12 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         objRow(0) = mRow_Csv("TENPO")
         objRowKey = gdtbTenpoTotal.Rows.Find(objRow)
         If objRowKey Is Nothing Then
-            mstrData = mstrData & Format(0, "###0.00").ToString & ","
+            mstrData = mstrData & Format(0, "###0.00") & ","
         Else
             If CDec(mRow_Csv("ZAIKO")) = 0 Or CDec(objRowKey("ZAIKO")) = 0 Then
-                mstrData = mstrData & Format(0, "###0.00").ToString & ","
+                mstrData = mstrData & Format(0, "###0.00") & ","
             Else
-                mstrData = mstrData & Format((CDec(mRow_Csv("ZAIKO")) / CDec(objRowKey("ZAIKO"))) * 100, "###0.00").ToString & ","
+                mstrData = mstrData & Format((CDec(mRow_Csv("ZAIKO")) / CDec(objRowKey("ZAIKO"))) * 100, "###0.00") & ","
             End If
 
         End If
@@ -820,11 +811,9 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         Dim intY As Integer = 0
         Dim dt As DataTable
         Dim odt As DataTable
-        Dim dtbMain2 As DataTable
         Dim strSort As String
         Dim dvSort As DataView
         Dim objRow() As Object
-        Dim objRowTot As DataRow = Nothing
         Dim mRowC As DataRow = Nothing
         Dim mRowTtl As DataRow = Nothing
         Dim objDataRow As DataRow
@@ -836,13 +825,8 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         Dim dtbWork As DataTable
         Dim drowWork As DataRow
 
-        mRowC = Nothing
-        mRowTtl = Nothing
-        drow = Nothing
-        drowWork = Nothing
         tbl = gdtbMain.Clone()
         dtbWork = gdtbMain.Clone()
-        dtbMain2 = gdtbMain.Clone()
         ' Two-part key, TENPO then BUMON. Clone keeps gdtbMain's primary key, so that key must be
         ' exactly these two columns in this order.
         ReDim objRow(1)
@@ -948,7 +932,6 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
     ''' the PDF output only for 0.
     ''' </summary>
     Private Function subPDFFile_Out() As Integer
-        Dim strFileName As String
         Dim intPDF_END As Integer
 
         gobjCommDB.mstrCSV_Write_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "ＰＤＦ書出し"
@@ -961,7 +944,6 @@ Public Class mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
 
-        strFileName = gobjCommDB.mstrCSV_Write_File_Name
 
         intPDF_END = gobjCommDB.mintCSV_Write_Status
         Select Case intPDF_END
