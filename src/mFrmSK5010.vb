@@ -757,113 +757,113 @@ Public Class mFrmSK5010
         'Flagが1以外の時は、もともとの初期設定のデータを使用する
         gudt項目Data(0).mintHome = 14 '//11桁　2010/03/22
 
-        Dim lngTmp_Array() As String
+        Dim strTmp_Array() As String
 
-        lngTmp_Array = Split(mXml画面定義.Xmlタイトル, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_基本)
+        strTmp_Array = Split(mXml画面定義.Xmlタイトル, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_基本)
 
-        lngTmp_Array = Split(mXml画面定義.Xml店舗, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_店舗)
+        strTmp_Array = Split(mXml画面定義.Xml店舗, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_店舗)
 
-        lngTmp_Array = Split(mXml画面定義.Xml年月, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_年月)
+        strTmp_Array = Split(mXml画面定義.Xml年月, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_年月)
 
-        lngTmp_Array = Split(mXml画面定義.Xml日付, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_日付)
+        strTmp_Array = Split(mXml画面定義.Xml日付, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_日付)
 
-        lngTmp_Array = Split(mXml画面定義.Xml大分類, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_大分)
+        strTmp_Array = Split(mXml画面定義.Xml大分類, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_大分)
 
-        lngTmp_Array = Split(mXml画面定義.Xml分類, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_分類)
+        strTmp_Array = Split(mXml画面定義.Xml分類, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_分類)
 
-        lngTmp_Array = Split(mXml画面定義.Xml部門, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_部門)
+        strTmp_Array = Split(mXml画面定義.Xml部門, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_部門)
 
-        lngTmp_Array = Split(mXml画面定義.Xml仕入先, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_仕入先)
+        strTmp_Array = Split(mXml画面定義.Xml仕入先, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_仕入先)
 
-        lngTmp_Array = Split(mXml画面定義.Xmlメーカー, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_メーカー)
+        strTmp_Array = Split(mXml画面定義.Xmlメーカー, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_メーカー)
 
-        lngTmp_Array = Split(mXml画面定義.Xml商品, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_商品)
+        strTmp_Array = Split(mXml画面定義.Xml商品, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_商品)
 
-        lngTmp_Array = Split(mXml画面定義.Xml得意先, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_得意先)
+        strTmp_Array = Split(mXml画面定義.Xml得意先, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_得意先)
 
-        lngTmp_Array = Split(mXml画面定義.Xml担当者, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_担当者)
+        strTmp_Array = Split(mXml画面定義.Xml担当者, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_担当者)
 
-        lngTmp_Array = Split(mXml画面定義.Xmlクラス, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_クラス)
+        strTmp_Array = Split(mXml画面定義.Xmlクラス, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_クラス)
 
-        lngTmp_Array = Split(mXml画面定義.Xml委託, ",") ' 2010/02/05 委託を先頭に移動
-        Call sub各項目定義変換処理(lngTmp_Array, C_委託)
+        strTmp_Array = Split(mXml画面定義.Xml委託, ",") ' 2010/02/05 委託を先頭に移動
+        Call sub各項目定義変換処理(strTmp_Array, C_委託)
 
-        lngTmp_Array = Split(mXml画面定義.Xmlレポート, ",") ' 2010/02/05 レポート追加
-        Call sub各項目定義変換処理(lngTmp_Array, C_レポート)
+        strTmp_Array = Split(mXml画面定義.Xmlレポート, ",") ' 2010/02/05 レポート追加
+        Call sub各項目定義変換処理(strTmp_Array, C_レポート)
 
-        lngTmp_Array = Split(mXml画面定義.Xmlレジ, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_レジ)
+        strTmp_Array = Split(mXml画面定義.Xmlレジ, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_レジ)
 
-        lngTmp_Array = Split(mXml画面定義.Xml品番, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_品番)
+        strTmp_Array = Split(mXml画面定義.Xml品番, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_品番)
 
-        lngTmp_Array = Split(mXml画面定義.Xmlカラー, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_カラー)
+        strTmp_Array = Split(mXml画面定義.Xmlカラー, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_カラー)
 
-        lngTmp_Array = Split(mXml画面定義.Xmlサイズ, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_サイズ)
+        strTmp_Array = Split(mXml画面定義.Xmlサイズ, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_サイズ)
 
-        lngTmp_Array = Split(mXml画面定義.Xml季節, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_季節)
+        strTmp_Array = Split(mXml画面定義.Xml季節, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_季節)
 
-        lngTmp_Array = Split(mXml画面定義.Xml年月日, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_年月日)
+        strTmp_Array = Split(mXml画面定義.Xml年月日, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_年月日)
 
 
-        lngTmp_Array = Split(mXml画面定義.Xml年月日２, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_年月日２)
+        strTmp_Array = Split(mXml画面定義.Xml年月日２, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_年月日２)
 
-        lngTmp_Array = Split(mXml画面定義.Xml年月日３, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_年月日３)
+        strTmp_Array = Split(mXml画面定義.Xml年月日３, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_年月日３)
 
-        lngTmp_Array = Split(mXml画面定義.Xml年月日４, ",")
-        Call sub各項目定義変換処理(lngTmp_Array, C_年月日４)
+        strTmp_Array = Split(mXml画面定義.Xml年月日４, ",")
+        Call sub各項目定義変換処理(strTmp_Array, C_年月日４)
 
         'チェックボックス項目
-        lngTmp_Array = Split(mXml画面定義.Xmlチェック1, ",")
-        Call subチェックボックス定義変換処理(lngTmp_Array, C_チェック1)
-        lngTmp_Array = Split(mXml画面定義.Xmlチェック2, ",")
-        Call subチェックボックス定義変換処理(lngTmp_Array, C_チェック2)
+        strTmp_Array = Split(mXml画面定義.Xmlチェック1, ",")
+        Call subチェックボックス定義変換処理(strTmp_Array, C_チェック1)
+        strTmp_Array = Split(mXml画面定義.Xmlチェック2, ",")
+        Call subチェックボックス定義変換処理(strTmp_Array, C_チェック2)
 
         'ラジオボックス項目
-        lngTmp_Array = Split(mXml画面定義.Xmlラジオ1, ",")
-        Call subラジオボックス定義変換処理(lngTmp_Array, C_ラジオ1)
-        lngTmp_Array = Split(mXml画面定義.Xmlラジオ2, ",")
-        Call subラジオボックス定義変換処理(lngTmp_Array, C_ラジオ2)
+        strTmp_Array = Split(mXml画面定義.Xmlラジオ1, ",")
+        Call subラジオボックス定義変換処理(strTmp_Array, C_ラジオ1)
+        strTmp_Array = Split(mXml画面定義.Xmlラジオ2, ",")
+        Call subラジオボックス定義変換処理(strTmp_Array, C_ラジオ2)
 
 
         '帳票ヘッダー項目
-        lngTmp_Array = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
-        Call sub帳票ヘッダー項目定義変換処理(lngTmp_Array, C_ヘッダー1)
-        lngTmp_Array = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
-        Call sub帳票ヘッダー項目定義変換処理(lngTmp_Array, C_ヘッダー2)
-        lngTmp_Array = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
-        Call sub帳票ヘッダー項目定義変換処理(lngTmp_Array, C_ヘッダー3)
-        lngTmp_Array = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
-        Call sub帳票ヘッダー項目定義変換処理(lngTmp_Array, C_ヘッダー4)
+        strTmp_Array = Split(mXml画面定義.Xml帳票ヘッダーA, ",")
+        Call sub帳票ヘッダー項目定義変換処理(strTmp_Array, C_ヘッダー1)
+        strTmp_Array = Split(mXml画面定義.Xml帳票ヘッダーB, ",")
+        Call sub帳票ヘッダー項目定義変換処理(strTmp_Array, C_ヘッダー2)
+        strTmp_Array = Split(mXml画面定義.Xml帳票ヘッダーC, ",")
+        Call sub帳票ヘッダー項目定義変換処理(strTmp_Array, C_ヘッダー3)
+        strTmp_Array = Split(mXml画面定義.Xml帳票ヘッダーD, ",")
+        Call sub帳票ヘッダー項目定義変換処理(strTmp_Array, C_ヘッダー4)
 
         'プリンター項目
         gstrPrinterNm = mXml画面定義.Xmlプリンター
 
 
         'Command項目 2010/04/13
-        lngTmp_Array = Split(mstrCommand, ",")
+        strTmp_Array = Split(mstrCommand, ",")
         ' This parses mstrCommand, which Load fills from Command() just before subXml_画面定義_Read is
         ' called. That assignment has to stay ahead of the XML read.
-        Call subＣｏｍｍａｎｄ項目定義変換処理(lngTmp_Array)
+        Call subＣｏｍｍａｎｄ項目定義変換処理(strTmp_Array)
 
 
     End Sub
@@ -887,9 +887,7 @@ Public Class mFrmSK5010
     End Sub
 
     Private Sub sub帳票ヘッダー項目定義変換処理(ByVal strData() As String, _
-                                        ByVal intI As Integer)
-
-        Dim i As Integer = intI
+                                        ByVal i As Integer)
 
         gudt帳票ヘッダー項目Data(i).mstrHeaderNm1 = strData(1)
         gudt帳票ヘッダー項目Data(i).mstrHeaderNm2 = strData(2)
@@ -927,9 +925,7 @@ Public Class mFrmSK5010
     End Sub
 
     Private Sub subチェックボックス定義変換処理(ByVal strData() As String, _
-                                ByVal intI As Integer)
-
-        Dim i As Integer = intI
+                                ByVal i As Integer)
         ' Field 0 is the Dummy marker and is skipped. Numeric fields are converted implicitly
         ' because Option Strict is Off, so text that is not a number throws InvalidCastException.
         ' The flag fields go through CBool, where "1" gives True and "0" gives False.
@@ -970,9 +966,7 @@ Public Class mFrmSK5010
     End Sub
 
     Private Sub subラジオボックス定義変換処理(ByVal strData() As String, _
-                                ByVal intI As Integer)
-
-        Dim i As Integer = intI
+                                ByVal i As Integer)
         gudtラジオボックス項目Data(i).mintFlag = strData(1)
         gudtラジオボックス項目Data(i).mstrGbxNm = strData(2)
         gudtラジオボックス項目Data(i).mintLocationX = strData(3)
@@ -1009,9 +1003,7 @@ Public Class mFrmSK5010
     End Sub
 
     Private Sub sub各項目定義変換処理(ByVal strData() As String, _
-                                ByVal intI As Integer)
-
-        Dim i As Integer = intI
+                                ByVal i As Integer)
 
         ' Each item string must have at least 19 fields, numbered 0 to 18, with field 0 the Dummy
         ' marker. A missing field throws IndexOutOfRangeException, and a non-numeric value in a
@@ -1039,7 +1031,7 @@ Public Class mFrmSK5010
 
         ' 品番 keeps its range as trimmed text because its default bounds are blanks and letters.
         ' Those cannot go into the Long fields that every other item uses.
-        If intI = C_品番 Then
+        If i = C_品番 Then
             gudt項目Data(i).mstrInitFrom = strData(13).Trim
             gudt項目Data(i).mstrInitTo = strData(14).Trim
         Else
@@ -1057,7 +1049,6 @@ Public Class mFrmSK5010
     Private Sub subGetSnameNM()
 
         Dim dc(1) As DataColumn
-        Dim strName As String = ""
 
         'ＳＮＡＭＥ統一名称型データテーブル生成
         dc(0) = gdtbSname.Columns.Add("MAIN", GetType(Integer))
@@ -1082,14 +1073,10 @@ Public Class mFrmSK5010
     '一旦テスト用に作成
     Public Sub gFrmプリント範囲_TxtIn(ByVal e As Integer)
 
-        Dim intID As Integer = e
-
     End Sub
 
     '2007/07/02 '2007/11/20
     Public Sub gFrmプリント範囲_ShownGo()
-
-        Dim txtBox As NnsTextBox.NnsTextBox
 
         With gFrmプリント範囲
             ''//2008/02/02テキストの初期化（
@@ -1137,19 +1124,10 @@ Public Class mFrmSK5010
     '// 一部保留 2007/02/19
     Public Sub gFrmプリント範囲_TxtChg(ByVal e As Integer)
 
-        Dim intID As Integer = e
-        Dim txtBox As NnsTextBox.NnsTextBox
-
-        With gFrmプリント範囲
-
-        End With
-
     End Sub
 
     '// 未使用
     Public Sub gFrmプリント範囲_Lost(ByVal e As Integer)
-
-        Dim intID As Integer = e
 
         If gFrmプリント範囲 Is Nothing Then Exit Sub
 
@@ -1694,7 +1672,6 @@ Public Class mFrmSK5010
     ''' </summary>
     Private Sub gFrmプリント範囲_Out(ByVal e As Integer)
 
-        Dim FrmPrint As New mFrmRptPrint
         Dim FrmSK5010 As New mFrmSK5010_店別ｱｲﾃﾑ別売上在庫構成比
         Dim FrmSK5010_S As FrmSK5010_設定
 
@@ -1751,9 +1728,7 @@ Public Class mFrmSK5010
 
         End With
 
-        FrmPrint.Dispose()
         frmプリント範囲 = Nothing
-        e = 0
 
     End Sub
 
@@ -2120,7 +2095,7 @@ Public Class mFrmSK5010
             If gudt項目Data(C_品番).mintFlag = 1 Then
                 ' For 品番, an empty From together with a To at or above "zzzzzzzzzzzzzzz" means
                 ' everything. This comparison is on strings, not numbers.
-                If CStr(gFrmプリント範囲.txt品番From.Text) = "" And CStr(gFrmプリント範囲.txt品番to.Text) >= "zzzzzzzzzzzzzzz" Then
+                If gFrmプリント範囲.txt品番From.Text = "" And gFrmプリント範囲.txt品番to.Text >= "zzzzzzzzzzzzzzz" Then
                 Else
                     ' The range travels as text in gstrHINBANFrom and gstrHINBANTo, not in lngFrom
                     ' and lngTo.
