@@ -107,34 +107,34 @@ Public Class RptSK5010_Out
     Private Sub sub検索条件設定処理()
         '印刷SCVに検索条件設定
 
-        Dim dtbTilet As New DataTable
+        Dim dtbTitle As New DataTable
         Dim intJ As Integer
         Dim sortFields As String
         Dim cnt As Integer
         sortFields = " POSY "
         '検索条件格納
-        Call subdtbTilet_New_Set(dtbTilet)
+        Call subdtbTitle_New_Set(dtbTitle)
         intJ = -1
         ' intJ starts at -1 and goes up by one for every Rows.Add, so afterwards it is the index
         ' of the last row. Every added row must bump it exactly once, or rows are skipped or
         ' Rows(i) runs past the end.
-        Call Sub検索条件格納(dtbTilet, intJ)
-        Dim dv As DataView = dtbTilet.DefaultView
+        Call Sub検索条件格納(dtbTitle, intJ)
+        Dim dv As DataView = dtbTitle.DefaultView
         ' Clone copies only the columns, and ImportRow then adds the rows in view order. Rows(i)
         ' on the original table follows insertion order, not the view sort, so the table is
         ' rebuilt to make row index equal print slot.
-        Dim dt As DataTable = dtbTilet.Clone
+        Dim dt As DataTable = dtbTitle.Clone
         ' Ascending, so a smaller POSY prints in an earlier slot.
         dv.Sort = sortFields
         Dim dr1 As DataRowView
         For Each dr1 In dv
             dt.ImportRow(dr1.Row)
         Next
-        dtbTilet.Clear()
-        dtbTilet = dt
+        dtbTitle.Clear()
+        dtbTitle = dt
         ' intJ still holds the last row index, since rebuilding keeps every row.
-        Call Sub検索条件設定(dtbTilet, intJ)
-        dtbTilet = Nothing
+        Call Sub検索条件設定(dtbTitle, intJ)
+        dtbTitle = Nothing
 
         For cnt = 1 To 2
             Select Case cnt
@@ -187,7 +187,7 @@ Public Class RptSK5010_Out
     ''' Clear removes rows only, not columns. Calling this twice on the same table would throw on
     ''' the duplicate column names, so it expects a fresh table.
     ''' </summary>
-    Private Sub subdtbTilet_New_Set(ByRef dtbtitle As DataTable)
+    Private Sub subdtbTitle_New_Set(ByRef dtbtitle As DataTable)
         '担当設定ようの検索条件
         dtbtitle.Clear()
 
