@@ -46,7 +46,9 @@ Public Class mFrmRptPrint
     End Sub
 
     Private Sub mFrmRptPrint_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
-        If gintPrintType <> 1 Then Close()
+        ' DialogResult ends the dialog at once; Mono ignores Close while the window manager still
+        ' has the result form active.
+        If gintPrintType <> 1 Then DialogResult = DialogResult.OK
     End Sub
 
     Private Sub mFrmRptPrint_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
